@@ -439,7 +439,7 @@ Public Class Form1
                 ' Explicit sizes come from the cn line after its two-letter prefix. For example, 0
                 ' 3 3 0.5 2 gives width 3, height 3, spacing 0.5 and colour 2. The type is then
                 ' stored as 0 so Wite_Moji writes the sizes back in full.
-                Dim strWork() As String = Split(strMojiType, " ")
+                Dim strWork() As String = Split(udtMoji(UBound(udtMoji)).strType, " ")
                 udtMoji(UBound(udtMoji)).dblWide = Val(strWork(1))
                 udtMoji(UBound(udtMoji)).dblHight = Val(strWork(2))
                 udtMoji(UBound(udtMoji)).dblKankaku = Val(strWork(3))
