@@ -24,10 +24,10 @@ Public Class Form1Tests
         thrFirst.Join()
     End Sub
 
-    Private Function Start(ByVal strSelection As String, ByVal strSetting As String, ByVal ParamArray udtAnswer() As DialogResult) As Form1
+    Private Function Start(ByVal strSelection As String, ByVal strDat As String, ByVal ParamArray udtAnswer() As DialogResult) As Form1
         Environment.CurrentDirectory = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())).FullName
         If strSelection <> "" Then File.WriteAllText("jwc_temp.txt", strSelection.Replace(";", vbCrLf))
-        If strSetting <> "" Then File.WriteAllText("kaikou_Henkan.dat", strSetting.Replace(";", vbCrLf) + vbCrLf)
+        If strDat <> "" Then File.WriteAllText("kaikou_Henkan.dat", strDat.Replace(";", vbCrLf) + vbCrLf)
         Array.ForEach(udtAnswer, AddressOf udtAnswers.Enqueue)
         tmrAnswer.Start()
         Dim frm As New Form1
