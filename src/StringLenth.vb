@@ -6,16 +6,9 @@ Module StringLenth
     ''' character half that, and the spacing stands between each two neighbouring characters.
     ''' </summary>
     Public Function Moji_Wide(ByVal strString As String, ByVal strWide As String, ByVal strKankaku As String) As Double
-        Dim dblWide As Double = 0
-        Dim intMoji As Integer
+        Dim intByteCount As Integer = System.Text.Encoding.GetEncoding("Shift_JIS").GetByteCount(strString)
 
-        For intMoji = 1 To Len(strString)
-            If intMoji > 1 Then
-                dblWide += Val(strKankaku)
-            End If
-            dblWide += Val(strWide) / 2 * System.Text.Encoding.GetEncoding("Shift_JIS").GetByteCount(Mid(strString, intMoji, 1))
-        Next
-        Return dblWide
+        Return Val(strWide) / 2 * intByteCount + Val(strKankaku) * Math.Max(Len(strString) - 1, 0)
     End Function
 
 End Module
