@@ -401,7 +401,7 @@ Public Class Form1
         ' Entries start at index 1. Element 0, made by ReDim udtMoji(0), stays empty, and
         ' Wite_Moji skips it.
         ReDim Preserve udtMoji(UBound(udtMoji) + 1)
-        Dim strDiv() As String = Split(LTrim(strBuff), " ")
+        Dim strDiv() As String = Split(LTrim(strBuff), " ", 6)
 
         If strGlay = "" Then
             ' Layer numbers are single hex digits, so f reads as 15. Once a block value is set, it
@@ -455,8 +455,8 @@ Public Class Form1
         udtMoji(UBound(udtMoji)).dblY1 = Val(strDiv(2))
         udtMoji(UBound(udtMoji)).dbl_LX = Val(strDiv(3))
         udtMoji(UBound(udtMoji)).dbl_LY = Val(strDiv(4))
-        ' The text field starts with a quote, which Mid drops. Because the record was split on
-        ' spaces, only the text up to its first space is kept.
+        ' The text field starts with a quote, which Mid drops. The split stops at the sixth field,
+        ' so a text with spaces is kept whole.
         udtMoji(UBound(udtMoji)).strString = Mid(strDiv(5), 2)
         ' CShort limits the record count to 32767. A larger index throws OverflowException.
         Call Discretion(Mid(strDiv(5), 2), CShort(UBound(udtMoji)))
@@ -706,13 +706,14 @@ Public Class Form1
                 udtMoji(Koshi_H_Index(i)).strType = "0"
                 ' The colour is the combo index plus one: the first entry gives 1, and 補助色 gives
                 ' 9.
-                udtMoji(Koshi_H_Index(i)).shtColor = ComboBox10.SelectedIndex + 1
-                dblKatamechi = StringLenth.Moji_Wide(udtMoji(Koshi_H_Index(i)).strString, CStr(udtMoji(Koshi_H_Index(i)).dblWide), CStr(udtMoji(Koshi_H_Index(i)).dblKankaku)) / 2 * dbl_SearchDistance + udtMoji(Koshi_H_Index(i)).dblX1
-                intStrCnt = StringLenth.Moji_Wide(udtMoji(Koshi_H_Index(i)).strString, CStr(udtMoji(Koshi_H_Index(i)).dblWide), CStr(udtMoji(Koshi_H_Index(i)).dblKankaku)) - _
-               StringLenth.Moji_Wide(strBef, CStr(udtMoji(Koshi_H_Index(i)).dblWide), CStr(udtMoji(Koshi_H_Index(i)).dblKankaku))
-                ' The start moves along the text direction by half the change in width, scaled: a
-                ' text 2 units wider moves 1 × scale forward. The height loop below uses old minus
-                ' new, so there a wider text moves back.
+                If CheckBox1.Checked Then
+                    udtMoji(Koshi_H_Index(i)).shtColor = ComboBox10.SelectedIndex + 1
+                End If
+                dblKatamechi = StringLenth.Moji_Wide(udtMoji(Koshi_H_Index(i)).strString, CStr(udtMoji(Koshi_H_Index(i)).dblWide), CStr(udtMoji(Koshi_H_Index(i)).dblKankaku)) * dbl_SearchDistance
+                intStrCnt = StringLenth.Moji_Wide(strBef, CStr(udtMoji(Koshi_H_Index(i)).dblWide), CStr(udtMoji(Koshi_H_Index(i)).dblKankaku)) - _
+               StringLenth.Moji_Wide(udtMoji(Koshi_H_Index(i)).strString, CStr(udtMoji(Koshi_H_Index(i)).dblWide), CStr(udtMoji(Koshi_H_Index(i)).dblKankaku))
+                ' The start moves back along the text direction by half the change in width,
+                ' scaled, so the text stays centred: a text 2 units wider moves 1 × scale back.
                 udtMoji(Koshi_H_Index(i)).dblX1 = udtMoji(Koshi_H_Index(i)).dblX1 + intStrCnt / 2 * dbl_SearchDistance * Math.Cos(dblKitenKakudo * dblPai / 180)
                 udtMoji(Koshi_H_Index(i)).dblY1 = udtMoji(Koshi_H_Index(i)).dblY1 + intStrCnt / 2 * dbl_SearchDistance * Math.Sin(dblKitenKakudo * dblPai / 180)
                 udtMoji(Koshi_H_Index(i)).dbl_LX = dblKatamechi * Math.Cos(dblKitenKakudo * dblPai / 180)
@@ -732,7 +733,7 @@ Public Class Form1
                     ' The top level is the level before its offset, plus the height, plus
                     ' TextBox2. With the figures above it reads (2180), the same sum as the
                     ' rewritten pair. gncKai stays 0 when no level text lay within the radius.
-                    strDegi = "(" + CStr(gncKai + Val(Hight_Kaikou(i)) + Val(TextBox2.Text)) + ")"
+                    strDegi = "(" + CStr(gncKai + CDbl(Hight_Kaikou(i)) + Val(TextBox2.Text)) + ")"
                     ' cc4 and cn0 with colour 9 are written before the new text so that the text
                     ' takes them.
                     strWriteBuff.Append("cc4" + vbCrLf)
@@ -745,8 +746,10 @@ Public Class Form1
                 udtMoji(Hight_Kaikou_Index(i)).strString = Replace(udtMoji(Hight_Kaikou_Index(i)).strString, CStr(Hight_Kaikou(i)), CStr(Hight_Kaikou(i) + Val(TextBox2.Text) - Val(TextBox3.Text)))
                 dblKitenKakudo = Angle_Calc.Angle_Mudeg_Radian_Calc(0, 0, udtMoji(Hight_Kaikou_Index(i)).dbl_LX, udtMoji(Hight_Kaikou_Index(i)).dbl_LY)
                 udtMoji(Hight_Kaikou_Index(i)).strType = "0"
-                udtMoji(Hight_Kaikou_Index(i)).shtColor = ComboBox10.SelectedIndex + 1
-                dblKatamechi = StringLenth.Moji_Wide(udtMoji(Hight_Kaikou_Index(i)).strString, CStr(udtMoji(Hight_Kaikou_Index(i)).dblWide), CStr(udtMoji(Hight_Kaikou_Index(i)).dblKankaku)) / 2 * dbl_SearchDistance + udtMoji(Hight_Kaikou_Index(i)).dblX1
+                If CheckBox1.Checked Then
+                    udtMoji(Hight_Kaikou_Index(i)).shtColor = ComboBox10.SelectedIndex + 1
+                End If
+                dblKatamechi = StringLenth.Moji_Wide(udtMoji(Hight_Kaikou_Index(i)).strString, CStr(udtMoji(Hight_Kaikou_Index(i)).dblWide), CStr(udtMoji(Hight_Kaikou_Index(i)).dblKankaku)) * dbl_SearchDistance
                 intStrCnt = StringLenth.Moji_Wide(strBef, CStr(udtMoji(Hight_Kaikou_Index(i)).dblWide), CStr(udtMoji(Hight_Kaikou_Index(i)).dblKankaku)) - _
                 StringLenth.Moji_Wide(udtMoji(Hight_Kaikou_Index(i)).strString, CStr(udtMoji(Hight_Kaikou_Index(i)).dblWide), CStr(udtMoji(Hight_Kaikou_Index(i)).dblKankaku))
                 udtMoji(Hight_Kaikou_Index(i)).dblX1 = udtMoji(Hight_Kaikou_Index(i)).dblX1 + intStrCnt / 2 * dbl_SearchDistance * Math.Cos(dblKitenKakudo * dblPai / 180)

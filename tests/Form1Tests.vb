@@ -64,18 +64,19 @@ Public Class Form1Tests
 
     ''' <summary>
     ''' One set at the angle of (3, 4): the level takes preset 3 (width 3, spacing 0.5), the height
-    ''' the cn0 sizes (width 4, spacing 1). FL±0 grows by 0.5 to FL-20, so it moves 25 along the
-    ''' text; (930) is 6 wider than 950 and one height up, turned about the height text's start.
+    ''' the cn0 sizes (width 4, spacing 1), and each vector is its new width × 100. FL±0 grows by 0.5
+    ''' to FL-20, so it moves 25 back along the text; (930) is 6 wider than 950 and one height up,
+    ''' turned about the height text's start. The symbol keeps its space.
     ''' </summary>
     <Fact>
     Public Sub Convert_WritesTempAndSavesSettings()
-        Dim frm As Form1 = Start(strHeader + "ch 0 0 600 800 ""AW-1;ch 480 -360 600 800 ""FL±0;cn0 4 4 1 6;ch 840 120 600 800 ""900",
+        Dim frm As Form1 = Start(strHeader + "ch 0 0 600 800 ""AW 1;ch 480 -360 600 800 ""FL±0;cn0 4 4 1 6;ch 840 120 600 800 ""900",
                                  strSetting.Replace("True;True", "True;False"))
         Find(Of CheckBox)(frm, "CheckBox2").Checked = True
         Find(Of Button)(frm, "Button1").PerformClick()
 
-        Assert.Equal(("hd;cc4;cn0 4 4 1 9;cc0;ch 340 120 840 1120 ""(930);lg0;ly0;cn3;cc0;ch 0 0 600 800 ""AW-1;" +
-                      "lg0;ly0;cn0 3 3 0.5 3;cc0;ch 495 -340 573 764 ""FL-20;lg0;ly0;cn0 4 4 1 3;cc0;ch 840 120 744 992 ""950;").Replace(";", vbCrLf),
+        Assert.Equal(("hd;cc4;cn0 4 4 1 9;cc0;ch 340 120 840 1120 ""(930);lg0;ly0;cn3;cc0;ch 0 0 600 800 ""AW 1;" +
+                      "lg0;ly0;cn0 3 3 0.5 3;cc0;ch 465 -380 570 760 ""FL-20;lg0;ly0;cn0 4 4 1 3;cc0;ch 840 120 480 640 ""950;").Replace(";", vbCrLf),
                      File.ReadAllText("temp.txt"))
         Assert.Equal(strSetting.Replace(";2", "; 2 ").Replace(";", vbCrLf) + vbCrLf, File.ReadAllText("kaikou_Henkan.dat"))
         Assert.True(frm.IsDisposed)
