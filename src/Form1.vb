@@ -257,42 +257,42 @@ Public Class Form1
                         Select Case strBuff.Substring(0, 2)
                             Case Is = "lg"
                                 If blnBlockStart Then
-                                    strGlay = VBStrings.Right(strBuff, 1)
+                                    strGlay = Strings.Right(strBuff, 1)
                                 Else
-                                    strDefGlay = VBStrings.Right(strBuff, 1)
+                                    strDefGlay = Strings.Right(strBuff, 1)
                                 End If
                             Case Is = "ly"
                                 If blnBlockStart Then
-                                    strLay = VBStrings.Right(strBuff, 1)
+                                    strLay = Strings.Right(strBuff, 1)
                                 Else
-                                    strDefLay = VBStrings.Right(strBuff, 1)
+                                    strDefLay = Strings.Right(strBuff, 1)
                                 End If
                             Case Is = "lc"
                                 If blnBlockStart Then
-                                    strLineColor = VBStrings.Mid(strBuff, 3)
+                                    strLineColor = Strings.Mid(strBuff, 3)
                                 Else
-                                    strDefLineColor = VBStrings.Mid(strBuff, 3)
+                                    strDefLineColor = Strings.Mid(strBuff, 3)
                                 End If
                             Case Is = "lt"
                                 If blnBlockStart Then
-                                    strLineType = VBStrings.Right(strBuff, 1)
+                                    strLineType = Strings.Right(strBuff, 1)
                                 Else
-                                    strDefLineType = VBStrings.Right(strBuff, 1)
+                                    strDefLineType = Strings.Right(strBuff, 1)
                                 End If
                             Case Is = "lw"
                                 If blnBlockStart Then
-                                    strLineWide = VBStrings.Right(strBuff, 1)
+                                    strLineWide = Strings.Right(strBuff, 1)
                                 Else
-                                    strDefLineWide = VBStrings.Right(strBuff, 1)
+                                    strDefLineWide = Strings.Right(strBuff, 1)
                                 End If
                             Case Is = "cn"
                                 If blnBlockStart Then
-                                    strMojiType = VBStrings.Mid(strBuff, 3)
+                                    strMojiType = Strings.Mid(strBuff, 3)
                                 Else
-                                    strDefMojiType = VBStrings.Mid(strBuff, 3)
+                                    strDefMojiType = Strings.Mid(strBuff, 3)
                                 End If
                             Case Is = "cc"
-                                strMojiKiten = VBStrings.Right(strBuff, 1)
+                                strMojiKiten = Strings.Right(strBuff, 1)
                             Case Is = "ms"
                                 blnCellStart = True
                         End Select
@@ -302,19 +302,19 @@ Public Class Form1
                         Select Case strBuff.Substring(0, 3)
                             Case Is = "cn0"
                                 If blnBlockStart Then
-                                    strMojiType = VBStrings.Mid(strBuff, 3)
+                                    strMojiType = Strings.Mid(strBuff, 3)
                                 Else
-                                    strDefMojiType = VBStrings.Mid(strBuff, 3)
+                                    strDefMojiType = Strings.Mid(strBuff, 3)
                                 End If
                                 cn0 = strBuff.Split(" ")
                             Case Is = "cn1"
                                 If blnBlockStart Then
-                                    strMojiType = VBStrings.Mid(strBuff, 3)
+                                    strMojiType = Strings.Mid(strBuff, 3)
                                 Else
-                                    strDefMojiType = VBStrings.Mid(strBuff, 3)
+                                    strDefMojiType = Strings.Mid(strBuff, 3)
                                 End If
                             Case Is = "hzs"
-                                strZumenSize = VBStrings.Mid(strBuff, 5)
+                                strZumenSize = Strings.Mid(strBuff, 5)
                             Case Is = "hcw"
                                 strHcw = strBuff.Split(" ")
                             Case Is = "hch"
@@ -324,21 +324,21 @@ Public Class Form1
                             Case Is = "hcc"
                                 strHcc = Split2.SplitSpace(strBuff, " ")
                             Case Is = "fil"
-                                strJwc_Temp_FileName = VBStrings.Mid(strBuff, 6)
+                                strJwc_Temp_FileName = Strings.Mid(strBuff, 6)
                             ' Font lines start with cn and a quote; the name follows the
                             ' three-character prefix.
                             Case Is = "cn"""
                                 If blnBlockStart Then
-                                    strFontName = VBStrings.Mid(strBuff, 4)
+                                    strFontName = Strings.Mid(strBuff, 4)
                                 Else
-                                    strDefFontName = VBStrings.Mid(strBuff, 4)
+                                    strDefFontName = Strings.Mid(strBuff, 4)
                                 End If
                             Case Is = "lc1"
-                                strSolidColor = VBStrings.Mid(strBuff, 6)
+                                strSolidColor = Strings.Mid(strBuff, 6)
                         End Select
 
                         '//-*　－＞　　hp項目を構造体に纏める
-                        Select Case VBStrings.Left(strBuff, 2)
+                        Select Case Strings.Left(strBuff, 2)
                             Case Is = "hp"
                                 strHp1 = Split2.SplitSpace(strBuff, " ")
                                 ' ReDim Preserve can only grow the last dimension, so each hp
@@ -350,7 +350,7 @@ Public Class Form1
                             Case Is = "hn"
                                 strHani = strBuff.Split(" ")
                             Case Is = "hk"
-                                strZikuKaku = VBStrings.Mid(strBuff, 4)
+                                strZikuKaku = Strings.Mid(strBuff, 4)
                             Case Is = "hs"
                                 strHs = strBuff.Split(" ")
                             ' Each text record becomes one udtMoji entry, in file order.
@@ -359,26 +359,26 @@ Public Class Form1
                             Case Is = "lg", "ly", "sl", "sc", "se", "so", "sg"
                                 '//-*　－＞　レイヤグーループ名とか頭出し
                             Case Is = "lg"
-                                strGreat = VBStrings.Left(strBuff, 3)
+                                strGreat = Strings.Left(strBuff, 3)
                                 If strGreat = "lgn" Then
-                                    strGlayName(intNum) = VBStrings.Left(strBuff, 4)
+                                    strGlayName(intNum) = Strings.Left(strBuff, 4)
                                 Else
-                                    intNum = VBStrings.Mid(strBuff, 3, 1)
-                                    intGlayProtect(intNum) = VBStrings.Left(strBuff, 5)
+                                    intNum = Strings.Mid(strBuff, 3, 1)
+                                    intGlayProtect(intNum) = Strings.Left(strBuff, 5)
                                 End If
 
                             Case Is = "ly"
                                 '//-専用文字要素 (レイヤグループ=E 文字レイヤー=8)
-                                strGreat = VBStrings.Left(strBuff, 3)
+                                strGreat = Strings.Left(strBuff, 3)
                                 If strGreat = "lyn" Then
-                                    strLayName(intNum, strNum) = VBStrings.Left(strBuff, 4)
+                                    strLayName(intNum, strNum) = Strings.Left(strBuff, 4)
                                 Else
-                                    strNum = VBStrings.Mid(strBuff, 3, 1)
-                                    intLayProtect(intNum, strNum) = VBStrings.Left(strBuff, 4)
+                                    strNum = Strings.Mid(strBuff, 3, 1)
+                                    intLayProtect(intNum, strNum) = Strings.Left(strBuff, 4)
                                 End If
                             Case Is = "BL"
                         End Select
-                        Select Case VBStrings.Left(strBuff, 1)
+                        Select Case Strings.Left(strBuff, 1)
                             Case Is = " "
                         End Select
                 End Select
@@ -485,7 +485,7 @@ Public Class Form1
             ' original text, which has the same length. FL+150 gives +150, and TP±0 gives 0.
             strConvString = Replace(StrConv(strString, VbStrConv.Uppercase), "TP", "FL")
             intDebb = InStrRev(strConvString, "L")
-            strConvString = VBStrings.Mid(strString, intDebb + 1)
+            strConvString = Strings.Mid(strString, intDebb + 1)
             strConvString = Replace(strConvString, "±", "")
             Koshi_H.Add(strConvString)
             Koshi_H_Index.Add(shtIndex)
