@@ -24,10 +24,7 @@ Public Class Form1
     Private dblMagnification As Double
     Private dblHiritsu As Double
     Private dblKitenKakudo As Double
-    ''' <summary>
-    ''' 4 × atan(1) is π.
-    ''' </summary>
-    Private dblPai As Double = 4 * Math.Atan(1)
+    Private dblPai As Double = Math.PI
 
     Private blnJw_Temp_Get As Boolean
     Private strZikuKaku As String
@@ -464,7 +461,6 @@ Public Class Form1
 
     Private Sub Discretion(ByVal strString As String, ByVal shtIndex As Short)
 
-        Dim bln As Boolean = False
         '強制的に大文字に
         strString = StrConv(strString, VbStrConv.Uppercase)
 
@@ -483,13 +479,12 @@ Public Class Form1
             Dim intDebb As Integer
             ' TP becomes FL so that the last L always ends the prefix. The figure is cut from the
             ' original text, which has the same length. FL+150 gives +150, and TP±0 gives 0.
-            strConvString = Replace(StrConv(strString, VbStrConv.Uppercase), "TP", "FL")
+            strConvString = Replace(strString, "TP", "FL")
             intDebb = InStrRev(strConvString, "L")
             strConvString = Strings.Mid(strString, intDebb + 1)
             strConvString = Replace(strConvString, "±", "")
             Koshi_H.Add(strConvString)
             Koshi_H_Index.Add(shtIndex)
-            bln = True
             Exit Sub
         End If
 
@@ -498,7 +493,6 @@ Public Class Form1
         If System.Text.RegularExpressions.Regex.IsMatch(strString, "AW|AD|SD|SW|SSD|SSW|WD|LD|SPD|SPW|PW|F-|CD|ACD|GB|STD|AG|SG|BT|STW|XD|XW|PD|LHD|SSS") Then
             Fugou.Add(strString)
             Fugo_Index.Add(shtIndex)
-            bln = True
             Exit Sub
         End If
         Dim num As Double
@@ -507,7 +501,6 @@ Public Class Form1
         If Double.TryParse(strString, System.Globalization.NumberStyles.Currency, System.Globalization.NumberFormatInfo.InvariantInfo, num) Then
             Hight_Kaikou.Add(strString)
             Hight_Kaikou_Index.Add(shtIndex)
-            bln = True
         Else
             '数字ではない文字だ
             strWriteBuff.Append("0 0 " + CStr(udtMoji(UBound(udtMoji)).dblX1) + " " + CStr(udtMoji(UBound(udtMoji)).dblY1) + vbCrLf)
@@ -642,10 +635,6 @@ Public Class Form1
     Private Sub Serach(ByVal shtIndex As Short)
         Dim i As Short
         Dim dblDistance As Double
-        Dim dblAngleD As Double
-        Dim dblAngleA As Double
-        Dim dblLX As Double
-        Dim dblLY As Double
         Dim dbl_SearchDistance As Double
         Dim gncKai As Double
         Dim strBef As String
@@ -664,17 +653,13 @@ Public Class Form1
         ' Element 0 of the split hs line is the token carrying the prefix, so layer group g reads
         ' element g+1. This value scales both the search radius and every text width below: 100
         ' with TextBox4 at 10 gives a radius of 1000.
-        dbl_SearchDistance = Val(strHs(Val(udtMoji(shtIndex).shtGLayer) + 1))
+        dbl_SearchDistance = Val(strHs(udtMoji(shtIndex).shtGLayer + 1))
         '
         '//-*　－＞　検索範囲指定（レイヤーグ番号による)
         '
         '//-----１　高さ
         For i = 0 To Koshi_H.Count - 1
-            dblAngleD = udtMoji(shtIndex).dblX1
-            dblAngleA = udtMoji(shtIndex).dblY1
-            dblLX = udtMoji(Koshi_H_Index(i)).dblX1
-            dblLY = udtMoji(Koshi_H_Index(i)).dblY1
-            dblDistance = Line_Distance(dblAngleD, dblAngleA, dblLX, dblLY)
+            dblDistance = Line_Distance(udtMoji(shtIndex).dblX1, udtMoji(shtIndex).dblY1, udtMoji(Koshi_H_Index(i)).dblX1, udtMoji(Koshi_H_Index(i)).dblY1)
             ' Only the first level text in file order within the radius is changed, not the
             ' nearest. The loop stops there.
             If dblDistance < dbl_SearchDistance * Val(TextBox4.Text) Then
@@ -723,11 +708,7 @@ Public Class Form1
         Next
         '//-----合体 開口の記入
         For i = 0 To Hight_Kaikou.Count - 1
-            dblAngleD = udtMoji(shtIndex).dblX1
-            dblAngleA = udtMoji(shtIndex).dblY1
-            dblLX = udtMoji(Hight_Kaikou_Index(i)).dblX1
-            dblLY = udtMoji(Hight_Kaikou_Index(i)).dblY1
-            dblDistance = Line_Distance(dblAngleD, dblAngleA, dblLX, dblLY)
+            dblDistance = Line_Distance(udtMoji(shtIndex).dblX1, udtMoji(shtIndex).dblY1, udtMoji(Hight_Kaikou_Index(i)).dblX1, udtMoji(Hight_Kaikou_Index(i)).dblY1)
             If dblDistance < dbl_SearchDistance * Val(TextBox4.Text) Then
                 If CheckBox2.Checked Then
                     ' The top level is the level before its offset, plus the height, plus
@@ -764,8 +745,8 @@ Public Class Form1
                     ' point and angle to Rotation.MojiRotation.
                     gncX1 = udtMoji(Hight_Kaikou_Index(i)).dblX1 + intStrCnt / 2 * dbl_SearchDistance
                     gncY1 = udtMoji(Hight_Kaikou_Index(i)).dblY1 + udtMoji(Hight_Kaikou_Index(i)).dblHight * dbl_SearchDistance
-                    Call Rotation.MojiRotation(CDbl(udtMoji(Hight_Kaikou_Index(i)).dblX1), _
-                                       CDbl(udtMoji(Hight_Kaikou_Index(i)).dblY1), _
+                    Call Rotation.MojiRotation(udtMoji(Hight_Kaikou_Index(i)).dblX1, _
+                                       udtMoji(Hight_Kaikou_Index(i)).dblY1, _
                                        gncX1, gncY1, dblKitenKakudo)
                     dblKatamechi = StringLenth.Moji_Wide(strDegi, CStr(udtMoji(Hight_Kaikou_Index(i)).dblWide), CStr(udtMoji(Hight_Kaikou_Index(i)).dblKankaku))
                     dbl_LX = dblKatamechi * dbl_SearchDistance * Math.Cos(dblKitenKakudo * dblPai / 180)
@@ -780,11 +761,9 @@ Public Class Form1
         Next
     End Sub
     Private Function Line_Distance(ByVal dbl_X1 As Double, ByVal dbl_Y1 As Double, ByVal dbl_X2 As Double, ByVal dbl_Y2 As Double) As Double
-        Dim dblDistance As Double
         ' This is plain Euclidean distance with the differences taken in Decimal: (0,0) to (3,4)
         ' gives 5. CDec throws OverflowException for coordinates beyond the Decimal range.
-        dblDistance = Math.Sqrt((CDec(dbl_X1) - CDec(dbl_X2)) ^ 2 + (CDec(dbl_Y1) - CDec(dbl_Y2)) ^ 2)
-        Return dblDistance
+        Return Math.Sqrt((CDec(dbl_X1) - CDec(dbl_X2)) ^ 2 + (CDec(dbl_Y1) - CDec(dbl_Y2)) ^ 2)
     End Function
 
     '//-エラー処理サブルーチン
