@@ -210,13 +210,13 @@ Public Class Form1
     Private Function Jwc_Temp_Get() As Boolean
         Dim strBuff As String
         Dim intNum As Integer
-        Dim strNum As Integer
+        Dim intLayNum As Integer
 
         Dim blnBlockStart As Boolean    '//-ブロック定義の始まり
         Dim blnCellStart As Boolean
         Dim blnTextStart As Boolean
 
-        Dim strGreat As String
+        Dim strHead As String
 
         '//-*　－＞　jwc_temp.txt　取得
         ReDim udtMoji(0)
@@ -356,8 +356,8 @@ Public Class Form1
                             Case Is = "lg", "ly", "sl", "sc", "se", "so", "sg"
                                 '//-*　－＞　レイヤグーループ名とか頭出し
                             Case Is = "lg"
-                                strGreat = Strings.Left(strBuff, 3)
-                                If strGreat = "lgn" Then
+                                strHead = Strings.Left(strBuff, 3)
+                                If strHead = "lgn" Then
                                     strGlayName(intNum) = Strings.Left(strBuff, 4)
                                 Else
                                     intNum = Strings.Mid(strBuff, 3, 1)
@@ -366,12 +366,12 @@ Public Class Form1
 
                             Case Is = "ly"
                                 '//-専用文字要素 (レイヤグループ=E 文字レイヤー=8)
-                                strGreat = Strings.Left(strBuff, 3)
-                                If strGreat = "lyn" Then
-                                    strLayName(intNum, strNum) = Strings.Left(strBuff, 4)
+                                strHead = Strings.Left(strBuff, 3)
+                                If strHead = "lyn" Then
+                                    strLayName(intNum, intLayNum) = Strings.Left(strBuff, 4)
                                 Else
-                                    strNum = Strings.Mid(strBuff, 3, 1)
-                                    intLayProtect(intNum, strNum) = Strings.Left(strBuff, 4)
+                                    intLayNum = Strings.Mid(strBuff, 3, 1)
+                                    intLayProtect(intNum, intLayNum) = Strings.Left(strBuff, 4)
                                 End If
                             Case Is = "BL"
                         End Select
@@ -476,12 +476,12 @@ Public Class Form1
 
         If System.Text.RegularExpressions.Regex.IsMatch(strString, "SL|FL|GL|TP") Then
             Dim strConvString As String
-            Dim intDebb As Integer
+            Dim intLastL As Integer
             ' TP becomes FL so that the last L always ends the prefix. The figure is cut from the
             ' original text, which has the same length. FL+150 gives +150, and TP±0 gives 0.
             strConvString = Replace(strString, "TP", "FL")
-            intDebb = InStrRev(strConvString, "L")
-            strConvString = Strings.Mid(strString, intDebb + 1)
+            intLastL = InStrRev(strConvString, "L")
+            strConvString = Strings.Mid(strString, intLastL + 1)
             strConvString = Replace(strConvString, "±", "")
             Koshi_H.Add(strConvString)
             Koshi_H_Index.Add(shtIndex)
@@ -636,18 +636,18 @@ Public Class Form1
         Dim i As Short
         Dim dblDistance As Double
         Dim dbl_SearchDistance As Double
-        Dim gncKai As Double
+        Dim dblKai As Double
         Dim strBef As String
-        Dim strAft As Double = 0
+        Dim dblAft As Double = 0
         Dim dblKatamechi As Double
         Dim dblKitenKakudo As Double
-        Dim intStrCnt As Double = 0
+        Dim dblWideDiff As Double = 0
         Dim strString As String = ""
         Dim dbl_LX As Double = 0
         Dim dbl_LY As Double = 0
 
-        Dim gncX1 As Double = 0
-        Dim gncY1 As Double = 0
+        Dim dblDegiX1 As Double = 0
+        Dim dblDegiY1 As Double = 0
         Dim strDegi As String = ""
 
         ' Element 0 of the split hs line is the token carrying the prefix, so layer group g reads
@@ -664,19 +664,19 @@ Public Class Form1
             ' nearest. The loop stops there.
             If dblDistance < dbl_SearchDistance * Val(TextBox4.Text) Then
                 If CheckBox2.Checked Then
-                    gncKai = Val(Koshi_H(i))
+                    dblKai = Val(Koshi_H(i))
                 End If
                 '//-*　－＞　開口の検索
                 strBef = udtMoji(Koshi_H_Index(i)).strString
                 ' Positive results get +, and zero gets ±. +150 with TextBox3 at -30 becomes +120.
-                strAft = Val(Koshi_H(i)) + Val(TextBox3.Text)
-                Select Case strAft
+                dblAft = Val(Koshi_H(i)) + Val(TextBox3.Text)
+                Select Case dblAft
                     Case Is > 0
-                        strString = "+" + CStr(strAft)
+                        strString = "+" + CStr(dblAft)
                     Case Is < 0
-                        strString = CStr(strAft)
+                        strString = CStr(dblAft)
                     Case Is = 0
-                        strString = "±" + CStr(strAft)
+                        strString = "±" + CStr(dblAft)
                 End Select
 
                 ' Discretion strips the ± sign, so a zero level is stored as 0. Putting ±0 back
@@ -695,12 +695,12 @@ Public Class Form1
                     udtMoji(Koshi_H_Index(i)).shtColor = ComboBox10.SelectedIndex + 1
                 End If
                 dblKatamechi = StringLenth.Moji_Wide(udtMoji(Koshi_H_Index(i)).strString, CStr(udtMoji(Koshi_H_Index(i)).dblWide), CStr(udtMoji(Koshi_H_Index(i)).dblKankaku)) * dbl_SearchDistance
-                intStrCnt = StringLenth.Moji_Wide(strBef, CStr(udtMoji(Koshi_H_Index(i)).dblWide), CStr(udtMoji(Koshi_H_Index(i)).dblKankaku)) - _
+                dblWideDiff = StringLenth.Moji_Wide(strBef, CStr(udtMoji(Koshi_H_Index(i)).dblWide), CStr(udtMoji(Koshi_H_Index(i)).dblKankaku)) - _
                StringLenth.Moji_Wide(udtMoji(Koshi_H_Index(i)).strString, CStr(udtMoji(Koshi_H_Index(i)).dblWide), CStr(udtMoji(Koshi_H_Index(i)).dblKankaku))
                 ' The start moves back along the text direction by half the change in width,
                 ' scaled, so the text stays centred: a text 2 units wider moves 1 × scale back.
-                udtMoji(Koshi_H_Index(i)).dblX1 = udtMoji(Koshi_H_Index(i)).dblX1 + intStrCnt / 2 * dbl_SearchDistance * Math.Cos(dblKitenKakudo * dblPai / 180)
-                udtMoji(Koshi_H_Index(i)).dblY1 = udtMoji(Koshi_H_Index(i)).dblY1 + intStrCnt / 2 * dbl_SearchDistance * Math.Sin(dblKitenKakudo * dblPai / 180)
+                udtMoji(Koshi_H_Index(i)).dblX1 = udtMoji(Koshi_H_Index(i)).dblX1 + dblWideDiff / 2 * dbl_SearchDistance * Math.Cos(dblKitenKakudo * dblPai / 180)
+                udtMoji(Koshi_H_Index(i)).dblY1 = udtMoji(Koshi_H_Index(i)).dblY1 + dblWideDiff / 2 * dbl_SearchDistance * Math.Sin(dblKitenKakudo * dblPai / 180)
                 udtMoji(Koshi_H_Index(i)).dbl_LX = dblKatamechi * Math.Cos(dblKitenKakudo * dblPai / 180)
                 udtMoji(Koshi_H_Index(i)).dbl_LY = dblKatamechi * Math.Sin(dblKitenKakudo * dblPai / 180)
                 Exit For
@@ -713,8 +713,8 @@ Public Class Form1
                 If CheckBox2.Checked Then
                     ' The top level is the level before its offset, plus the height, plus
                     ' TextBox2. With the figures above it reads (2180), the same sum as the
-                    ' rewritten pair. gncKai stays 0 when no level text lay within the radius.
-                    strDegi = "(" + CStr(gncKai + CDbl(Hight_Kaikou(i)) + Val(TextBox2.Text)) + ")"
+                    ' rewritten pair. dblKai stays 0 when no level text lay within the radius.
+                    strDegi = "(" + CStr(dblKai + CDbl(Hight_Kaikou(i)) + Val(TextBox2.Text)) + ")"
                     ' cc4 and cn0 with colour 9 are written before the new text so that the text
                     ' takes them.
                     strWriteBuff.Append("cc4" + vbCrLf)
@@ -731,29 +731,29 @@ Public Class Form1
                     udtMoji(Hight_Kaikou_Index(i)).shtColor = ComboBox10.SelectedIndex + 1
                 End If
                 dblKatamechi = StringLenth.Moji_Wide(udtMoji(Hight_Kaikou_Index(i)).strString, CStr(udtMoji(Hight_Kaikou_Index(i)).dblWide), CStr(udtMoji(Hight_Kaikou_Index(i)).dblKankaku)) * dbl_SearchDistance
-                intStrCnt = StringLenth.Moji_Wide(strBef, CStr(udtMoji(Hight_Kaikou_Index(i)).dblWide), CStr(udtMoji(Hight_Kaikou_Index(i)).dblKankaku)) - _
+                dblWideDiff = StringLenth.Moji_Wide(strBef, CStr(udtMoji(Hight_Kaikou_Index(i)).dblWide), CStr(udtMoji(Hight_Kaikou_Index(i)).dblKankaku)) - _
                 StringLenth.Moji_Wide(udtMoji(Hight_Kaikou_Index(i)).strString, CStr(udtMoji(Hight_Kaikou_Index(i)).dblWide), CStr(udtMoji(Hight_Kaikou_Index(i)).dblKankaku))
-                udtMoji(Hight_Kaikou_Index(i)).dblX1 = udtMoji(Hight_Kaikou_Index(i)).dblX1 + intStrCnt / 2 * dbl_SearchDistance * Math.Cos(dblKitenKakudo * dblPai / 180)
-                udtMoji(Hight_Kaikou_Index(i)).dblY1 = udtMoji(Hight_Kaikou_Index(i)).dblY1 + intStrCnt / 2 * dbl_SearchDistance * Math.Sin(dblKitenKakudo * dblPai / 180)
+                udtMoji(Hight_Kaikou_Index(i)).dblX1 = udtMoji(Hight_Kaikou_Index(i)).dblX1 + dblWideDiff / 2 * dbl_SearchDistance * Math.Cos(dblKitenKakudo * dblPai / 180)
+                udtMoji(Hight_Kaikou_Index(i)).dblY1 = udtMoji(Hight_Kaikou_Index(i)).dblY1 + dblWideDiff / 2 * dbl_SearchDistance * Math.Sin(dblKitenKakudo * dblPai / 180)
                 udtMoji(Hight_Kaikou_Index(i)).dbl_LX = dblKatamechi * Math.Cos(dblKitenKakudo * dblPai / 180)
                 udtMoji(Hight_Kaikou_Index(i)).dbl_LY = dblKatamechi * Math.Sin(dblKitenKakudo * dblPai / 180)
                 If CheckBox2.Checked Then
-                    intStrCnt = StringLenth.Moji_Wide(udtMoji(Hight_Kaikou_Index(i)).strString, CStr(udtMoji(Hight_Kaikou_Index(i)).dblWide), CStr(udtMoji(Hight_Kaikou_Index(i)).dblKankaku)) - _
+                    dblWideDiff = StringLenth.Moji_Wide(udtMoji(Hight_Kaikou_Index(i)).strString, CStr(udtMoji(Hight_Kaikou_Index(i)).dblWide), CStr(udtMoji(Hight_Kaikou_Index(i)).dblKankaku)) - _
                StringLenth.Moji_Wide(strDegi, CStr(udtMoji(Hight_Kaikou_Index(i)).dblWide), CStr(udtMoji(Hight_Kaikou_Index(i)).dblKankaku))
                     ' The top level sits one text height above the height text, offset by half the
                     ' width difference. It is computed unrotated and then passed with the base
                     ' point and angle to Rotation.MojiRotation.
-                    gncX1 = udtMoji(Hight_Kaikou_Index(i)).dblX1 + intStrCnt / 2 * dbl_SearchDistance
-                    gncY1 = udtMoji(Hight_Kaikou_Index(i)).dblY1 + udtMoji(Hight_Kaikou_Index(i)).dblHight * dbl_SearchDistance
+                    dblDegiX1 = udtMoji(Hight_Kaikou_Index(i)).dblX1 + dblWideDiff / 2 * dbl_SearchDistance
+                    dblDegiY1 = udtMoji(Hight_Kaikou_Index(i)).dblY1 + udtMoji(Hight_Kaikou_Index(i)).dblHight * dbl_SearchDistance
                     Call Rotation.MojiRotation(udtMoji(Hight_Kaikou_Index(i)).dblX1, _
                                        udtMoji(Hight_Kaikou_Index(i)).dblY1, _
-                                       gncX1, gncY1, dblKitenKakudo)
+                                       dblDegiX1, dblDegiY1, dblKitenKakudo)
                     dblKatamechi = StringLenth.Moji_Wide(strDegi, CStr(udtMoji(Hight_Kaikou_Index(i)).dblWide), CStr(udtMoji(Hight_Kaikou_Index(i)).dblKankaku))
                     dbl_LX = dblKatamechi * dbl_SearchDistance * Math.Cos(dblKitenKakudo * dblPai / 180)
                     dbl_LY = dblKatamechi * dbl_SearchDistance * Math.Sin(dblKitenKakudo * dblPai / 180)
                     ' The new text takes the base point code of the height text.
                     strWriteBuff.Append("cc" + CStr(udtMoji(Hight_Kaikou_Index(i)).intKiten) + vbCrLf)
-                    strWriteBuff.Append("ch " + CStr(gncX1) + " " + CStr(gncY1) + " " + _
+                    strWriteBuff.Append("ch " + CStr(dblDegiX1) + " " + CStr(dblDegiY1) + " " + _
                                          CStr(dbl_LX) + " " + CStr(dbl_LY) + " """ + strDegi + vbCrLf)
                 End If
                 Exit For
